@@ -1,0 +1,9 @@
+Public Class CustomizeTab
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' Replaces the button's designer-set Cancel result, so ShowDialog returns OK.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+End Class
