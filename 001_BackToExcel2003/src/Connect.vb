@@ -99,7 +99,7 @@ Public Class Connect
 
     ''' <summary>This method is called when the Microsoft Office Excel 2007 Ribbon is loaded.</summary>
     ''' <param name="ribbon">The Microsoft Office Excel 2007 Ribbon that was loaded.</param>
-    Public Sub OnLoad(ByVal ribbon As IRibbonUI) Implements IRibbonExtensibility.OnLoad
+    Public Sub OnLoad(ByVal ribbon As IRibbonUI)
 
         ' Get an object representing the Microsoft Office Excel 2007 Ribbon.
         myRibbon = ribbon

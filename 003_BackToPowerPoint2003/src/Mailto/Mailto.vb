@@ -4,6 +4,7 @@ Namespace Mailto
     ''' Fields follow the Simple MAPI message layout in order; recipCount and fileCount count the
     ''' entries at recips and files.
     ''' </summary>
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)> _
     Public Class MapiMessage
         Public reserved As Integer
         Public subject As String
@@ -19,6 +20,7 @@ Namespace Mailto
         Public files As IntPtr
     End Class
 
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)> _
     Public Class MapiFileDesc
         Public reserved As Integer
         Public flags As Integer
@@ -28,6 +30,7 @@ Namespace Mailto
         Public type As IntPtr
     End Class
 
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)> _
     Public Class MapiRecipDesc
         Public reserved As Integer
         Public recipClass As Integer
