@@ -91,6 +91,7 @@ Public Class JobTests
         Assert.EndsWith(" pressed=True", lines("ViewStatusBar"))
         Assert.Equal("button AboutMSOfficeExcel ""Microsoft Office Excel のバージョン情報(&A)""", lines("AboutMSOfficeExcel"))
         Assert.Equal("Excel: Status Bar hidden", Run(host, "click ViewStatusBar").Trim())
+        Assert.EndsWith(" pressed=False", Snapshot(host)("ViewStatusBar"))
         Assert.Equal("Excel: About Microsoft Office Excel box opened", Run(host, "click AboutMSOfficeExcel").Trim())
     End Sub
 

@@ -86,9 +86,8 @@ Public Class RibbonTests
     ''' </summary>
     <Theory, MemberData(NameOf(Programs))>
     Public Sub TheSettingsDialogShowsToolBarsAndStartsFromScratchNextTime(ByVal program As String)
-        Dim progId As String = "BackTo" & program & "2003.Connect"
-        Assert.Equal(Resource(program, "CustomUI"), CreateObject(progId).GetCustomUI(""))
         Dim host As New Host(program)
+        Assert.StartsWith("ribbon startFromScratch=false" & vbLf, Run(host, "show"))
         Dim message As String = Nothing
         OnNextForm(Sub(dialog)
                        CType(dialog.Controls.Find("chkWebToolBar", True)(0), CheckBox).Checked = True
@@ -103,7 +102,7 @@ Public Class RibbonTests
         Assert.Contains("MS Office " & program & " 2007を一旦終了させてから再起動してください。", message)
         Assert.EndsWith(" visible=True", Snapshot(host)("WebToolGroup"))
         host.Quit()
-        Assert.Equal(Resource(program, "CustomUIStartFromScratch"), CreateObject(progId).GetCustomUI(""))
+        Assert.StartsWith("ribbon startFromScratch=true" & vbLf, Run(New Host(program), "show"))
     End Sub
 
 End Class

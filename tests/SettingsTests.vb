@@ -47,8 +47,11 @@ Public Class SettingsTests
     <Theory, MemberData(NameOf(Programs))>
     Public Sub SettingsLastToTheNextSession(ByVal program As String)
         Dim first As New Host(program)
-        Run(first, "click ViewControlToolBox", "click FileOpenView1")
-        Assert.EndsWith(" visible=True", Snapshot(first)("ControlToolGroup"))
+        Run(first, "click ViewControlToolBox")
+        Dim shown As Dictionary(Of String, String) = Snapshot(first)
+        Assert.EndsWith(" visible=True", shown("ControlToolGroup"))
+        Assert.EndsWith(" pressed=True", shown("ViewControlToolBox"))
+        Run(first, "click FileOpenView1")
         first.Quit()
 
         Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(Root & program & "\Back to 2003")

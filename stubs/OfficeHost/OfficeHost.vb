@@ -4,8 +4,9 @@
 ' commands read from standard input, calling the add-in's callbacks by name as Office does
 ' through IDispatch.
 '   OfficeHost Excel|Word|PowerPoint
-'   show         the tab: one line a group or control, with its label and getVisible/getPressed
-'   click ID     the control's onAction
+'   show         the ribbon's startFromScratch, then the tab: one line a group or control, with
+'                its label and getVisible/getPressed
+'   click ID     the control's onAction; a toggleButton or checkBox keeps the state it is clicked to
 '   menu ID      a dynamicMenu's getContent; its items can then be clicked
 '   quit         (or the end of input) disconnects the add-in
 Imports System.Xml
@@ -18,6 +19,8 @@ Public Module OfficeHost
         Dim host As New Host(args(0))
         Dim line As String = Console.ReadLine()
         Do While line IsNot Nothing AndAlso host.Execute(line)
+            ' Office's message loop: a closed dialog leaves the screen.
+            System.Windows.Forms.Application.DoEvents()
             line = Console.ReadLine()
         Loop
         host.Quit()
@@ -31,6 +34,7 @@ Public Class Host
 
     Private ReadOnly addIn As Object
     Private custom As Array = New Object() {}
+    Private ReadOnly ribbon As XmlElement
     Private ReadOnly tab As XmlElement
     Private menuContent As XmlElement
     ' Callback answers by control id and attribute, kept until the add-in invalidates them.
@@ -61,6 +65,7 @@ Public Class Host
 
         Dim doc As New XmlDocument()
         doc.LoadXml(CType(addIn, IRibbonExtensibility).GetCustomUI(ribbonID))
+        ribbon = CType(doc.SelectSingleNode("//*[local-name()='ribbon']"), XmlElement)
         tab = CType(doc.SelectSingleNode("//*[local-name()='tab']"), XmlElement)
         CallByName(addIn, doc.DocumentElement.GetAttribute("onLoad"), CallType.Method, Me)
     End Sub
@@ -74,12 +79,16 @@ Public Class Host
             Case "quit"
                 Return False
             Case "show"
+                Console.WriteLine("ribbon startFromScratch=" & ribbon.GetAttribute("startFromScratch"))
                 Show(tab, 0)
             Case "click"
                 If control Is Nothing OrElse control.GetAttribute("onAction") = "" Then
                     Console.WriteLine("no control with an action: " & words(1))
                 ElseIf control.LocalName = "toggleButton" OrElse control.LocalName = "checkBox" Then
-                    CallByName(addIn, control.GetAttribute("onAction"), CallType.Method, New RibbonControl(IdOf(control)), Not CBool(Ask(control, "getPressed")))
+                    ' Office flips the state itself and keeps it until the control is invalidated.
+                    Dim pressed As Boolean = Not CBool(Ask(control, "getPressed"))
+                    answers(IdOf(control) & "|getPressed") = pressed
+                    CallByName(addIn, control.GetAttribute("onAction"), CallType.Method, New RibbonControl(IdOf(control)), pressed)
                 Else
                     CallByName(addIn, control.GetAttribute("onAction"), CallType.Method, New RibbonControl(IdOf(control)))
                 End If
