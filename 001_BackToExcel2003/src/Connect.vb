@@ -178,6 +178,7 @@ Public Class Connect
             myRibbon.Invalidate()
 
         End If
+        cusTab.Dispose()
 
     End Sub
 
@@ -448,6 +449,7 @@ Public Class Connect
     Public Sub OnAboutBackTo2003(ByVal control As IRibbonControl)
         Dim dlgAbout As New About
         dlgAbout.ShowDialog()
+        dlgAbout.Dispose()
     End Sub
 
     ''' <summary>This method is called to get the Text value of the "About Microsoft Office Excel".</summary>

@@ -176,6 +176,7 @@ Imports Microsoft.Win32
             ' at once.
             myRibbon.Invalidate()
         End If
+        dialog.Dispose()
     End Sub
 
     ''' <summary>
@@ -352,6 +353,7 @@ Imports Microsoft.Win32
     Sub OnAboutBackTo2003(ByVal control As Office.IRibbonControl)
         Dim dialog As New About()
         dialog.ShowDialog()
+        dialog.Dispose()
     End Sub
 
     ''' <summary>

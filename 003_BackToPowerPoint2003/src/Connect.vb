@@ -125,6 +125,7 @@ Public Class Connect
             ' just set are shown.
             myRibbon.Invalidate()
         End If
+        dlg.Dispose()
     End Sub
 
     Public Function GetRecentFilesList(ByVal control As IRibbonControl) As String
@@ -307,6 +308,7 @@ Public Class Connect
     Public Sub OnAboutBackTo2003(ByVal control As IRibbonControl)
         Dim dlg As New About
         dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     Public Function VisibilityOfToolBars(ByVal control As IRibbonControl) As Boolean
