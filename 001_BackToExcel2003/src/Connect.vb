@@ -408,7 +408,7 @@ Public Class Connect
     Public Sub OnHelpBackTo2003(ByVal control As IRibbonControl)
         ' Help.chm is looked for in the add-in's own folder and opened with hh.exe.
         If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\Help.chm") Then
-            Shell("hh.exe " & My.Application.Info.DirectoryPath & "\Help.chm", AppWinStyle.NormalFocus)
+            Shell("hh.exe """ & My.Application.Info.DirectoryPath & "\Help.chm""", AppWinStyle.NormalFocus)
         Else
             MsgBox("ヘルプファイルが見つかりません。", MsgBoxStyle.Critical, "Back to 2003")
         End If

@@ -314,7 +314,7 @@ Imports Microsoft.Win32
     Sub OnHelpBackTo2003(ByVal control As Office.IRibbonControl)
         ' The help file is looked up in the folder of the add-in assembly.
         If (File.Exists(My.Application.Info.DirectoryPath & "\Help.chm")) Then
-            Shell("hh.exe " & My.Application.Info.DirectoryPath & "\Help.chm", AppWinStyle.NormalFocus)
+            Shell("hh.exe """ & My.Application.Info.DirectoryPath & "\Help.chm""", AppWinStyle.NormalFocus)
         Else
             MsgBox("ヘルプファイルが見つかりません。", _
                     MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, _
