@@ -202,7 +202,7 @@ Public Class Connect
         bVisibilityOfStatusBar = Not bVisibilityOfStatusBar
 
         ' Set the state of the StatusBar.
-        CType(applicationObject.CommandBars, Microsoft.Office.Core.CommandBars).Item("Status Bar").Visible = bVisibilityOfStatusBar
+        applicationObject.CommandBars.Item("Status Bar").Visible = bVisibilityOfStatusBar
     End Sub
 
     ''' <summary>This method is called to get the content in the Recent Files group list of the Microsoft Office Button menu.</summary>
@@ -372,18 +372,18 @@ Public Class Connect
         Try
             ' Workbooks is a COM collection indexed from 1.
             For i = 1 To applicationObject.Workbooks.Count
-                If CType(applicationObject.Workbooks.Item(i), Workbook).FullName = strFilePath Then
+                If applicationObject.Workbooks.Item(i).FullName = strFilePath Then
                     ' A book that is already open is only activated, through the window named
                     ' after it, and is not opened a second time.
-                    applicationObject.Windows.Item(CType(applicationObject.Workbooks.Item(i), Workbook).Name).Activate()
+                    applicationObject.Windows.Item(applicationObject.Workbooks.Item(i).Name).Activate()
                     Exit Sub
                 End If
             Next i
 
-            applicationObject.Workbooks.Open((strFilePath))
+            applicationObject.Workbooks.Open(strFilePath)
             ' Saved is set to True so that Excel does not treat the book it has just opened as
             ' changed.
-            CType(applicationObject.ActiveWorkbook, Workbook).Saved = True
+            applicationObject.ActiveWorkbook.Saved = True
 
         Catch excp
 
@@ -460,7 +460,7 @@ Public Class Connect
         Dim clsFac As CommandBarControl
         ' FindControl returns Nothing when no built-in button with id 927 exists, and reading
         ' Caption then throws.
-        clsFac = CType(applicationObject.CommandBars, CommandBars).FindControl(MsoControlType.msoControlButton, 927)
+        clsFac = applicationObject.CommandBars.FindControl(MsoControlType.msoControlButton, 927)
         Return clsFac.Caption
 
     End Function
@@ -471,7 +471,7 @@ Public Class Connect
         Dim clsFac As CommandBarControl
         ' This is the same control that supplies the label, so the label and the action refer to
         ' one built-in command.
-        clsFac = CType(applicationObject.CommandBars, CommandBars).FindControl(MsoControlType.msoControlButton, 927)
+        clsFac = applicationObject.CommandBars.FindControl(MsoControlType.msoControlButton, 927)
         clsFac.Execute()
     End Sub
 
