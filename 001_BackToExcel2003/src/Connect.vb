@@ -418,24 +418,24 @@ Public Class Connect
     ''' <param name="control">The Ribbon control that was called this method.</param>
     Public Sub OnMailToBackTo2003(ByVal Control As IRibbonControl)
         ' Open the Popup-Dialog to send a mail to the support address.
-        Dim isNotOpen As Boolean = False
+        Dim isOpen As Boolean = False
 
-        ' Outlook Express is tried first, then Windows Mail, both under Program Files. isNotOpen
+        ' Outlook Express is tried first, then Windows Mail, both under Program Files. isOpen
         ' becomes True once one of them has been started.
         Dim exeFile As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Outlook Express\msimn.exe"
         If System.IO.File.Exists(exeFile) Then
             Shell(exeFile & " /mailurl:mailto:support@mail.example", AppWinStyle.NormalFocus)
-            isNotOpen = True
+            isOpen = True
         Else
             exeFile = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Windows Mail\WinMail.exe"
             If System.IO.File.Exists(exeFile) Then
                 Shell(exeFile & " /mailurl:mailto:support@mail.example", AppWinStyle.NormalFocus)
-                isNotOpen = True
+                isOpen = True
             End If
         End If
 
         ' Otherwise use MAPI to send a mail to the support address.
-        If Not isNotOpen Then
+        If Not isOpen Then
             ' Mailto.MAPI is used only when neither mail program was found.
             Dim obj As New Mailto.MAPI()
             'Add Recipientions and create email with subject and bodytext
@@ -457,22 +457,22 @@ Public Class Connect
     ''' <returns>Returns the Text value of About of the original Excel.</returns>
     Public Function GetLabelAboutMSOfficeExcel(ByVal control As IRibbonControl) As String
 
-        Dim clsFac As CommandBarControl
+        Dim ctlAbout As CommandBarControl
         ' FindControl returns Nothing when no built-in button with id 927 exists, and reading
         ' Caption then throws.
-        clsFac = applicationObject.CommandBars.FindControl(MsoControlType.msoControlButton, 927)
-        Return clsFac.Caption
+        ctlAbout = applicationObject.CommandBars.FindControl(MsoControlType.msoControlButton, 927)
+        Return ctlAbout.Caption
 
     End Function
 
     ''' <summary>This method is called when "About Microsoft Office Excel" button is clicked.</summary>
     ''' <param name="control">The Ribbon control that was called this method.</param>
     Public Sub OnAboutMSOfficeExcel(ByVal control As IRibbonControl)
-        Dim clsFac As CommandBarControl
+        Dim ctlAbout As CommandBarControl
         ' This is the same control that supplies the label, so the label and the action refer to
         ' one built-in command.
-        clsFac = applicationObject.CommandBars.FindControl(MsoControlType.msoControlButton, 927)
-        clsFac.Execute()
+        ctlAbout = applicationObject.CommandBars.FindControl(MsoControlType.msoControlButton, 927)
+        ctlAbout.Execute()
     End Sub
 
     ''' <summary>This method is called to get the visibility value of a Ribbon Item.</summary>
