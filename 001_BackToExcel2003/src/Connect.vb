@@ -481,8 +481,6 @@ Public Class Connect
     Public Function VisibilityOfToolBars(ByVal control As IRibbonControl) As Boolean
         Dim strControlId As String = control.Id
 
-        Dim bolResult As Boolean
-
         ' ControlToolGroup is not listed here; its visibility comes from
         ' VisibilityOfControlToolBar.
         Select Case strControlId
@@ -520,8 +518,8 @@ Public Class Connect
                 Return bVisibilityOfProtectionToolBar
         End Select
 
-        ' Any other id returns bolResult, which is never assigned and so is False.
-        Return bolResult
+        ' Any other id is hidden.
+        Return False
 
     End Function
 
