@@ -37,9 +37,9 @@ Namespace Mailto
         Public name As String
         Public address As String
         ''' <summary>
-        ''' eIDSize gives the byte length of the entry ID at enTryID.
+        ''' eIDSize gives the byte length of the entry ID at entryID.
         ''' </summary>
         Public eIDSize As Integer
-        Public enTryID As IntPtr
+        Public entryID As IntPtr
     End Class
 End Namespace
