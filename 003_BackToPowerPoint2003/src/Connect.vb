@@ -134,7 +134,7 @@ Public Class Connect
         Dim iFileCount As Integer
         Dim iFiles As Integer
         Dim iLoop As Integer
-        Dim iCheck As Object
+        Dim objMaxDisplay As Object
 
         strMenuContentXml = "<menu xmlns='http://schemas.microsoft.com/office/2006/01/customui'>" & Environment.NewLine
         strMenuContentXml &= "<button idMso='FileNew'/>" & Environment.NewLine
@@ -169,8 +169,8 @@ Public Class Connect
             ' The count includes the "Max Display" value when it exists. That is why one is
             ' subtracted in the branch below.
             iFileCount = rkPowerPoint.GetValueNames.Length
-            iCheck = rkPowerPoint.GetValue("Max Display")
-            If iCheck Is Nothing Then
+            objMaxDisplay = rkPowerPoint.GetValue("Max Display")
+            If objMaxDisplay Is Nothing Then
                 ' With no "Max Display", at most 17 entries are listed. For example, 20 value
                 ' names give 17 and 5 give 5.
                 iFiles = 17
@@ -178,7 +178,7 @@ Public Class Connect
                     iFiles = iFileCount
                 End If
             Else
-                iFiles = CInt(iCheck)
+                iFiles = CInt(objMaxDisplay)
                 If iFileCount <= iFiles Then
                     ' "Max Display" is itself one of the value names. For example, 6 names
                     ' with Max Display = 9 give 5 files.
@@ -194,7 +194,7 @@ Public Class Connect
                 ' in enumeration order. This is done only when "Max Display" exists, and the
                 ' code expects that name to come first.
                 Array.Reverse(arrMruIndexingList)
-                If iCheck IsNot Nothing Then
+                If objMaxDisplay IsNot Nothing Then
                     Array.Resize(arrMruIndexingList, arrMruIndexingList.Length - 1)
                 End If
                 Array.Reverse(arrMruIndexingList)
