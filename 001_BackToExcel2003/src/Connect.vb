@@ -479,11 +479,9 @@ Public Class Connect
     ''' <param name="control">The Ribbon control that was called this method.</param>
     ''' <returns>Returns the visibility of the Ribbon Items.</returns>
     Public Function VisibilityOfToolBars(ByVal control As IRibbonControl) As Boolean
-        Dim strControlId As String = control.Id
-
         ' ControlToolGroup is not listed here; its visibility comes from
         ' VisibilityOfControlToolBar.
-        Select Case strControlId
+        Select Case control.Id
             Case "WatchWindowToolGroup"
                 Return bVisibilityOfWatchWindowToolBar
             Case "VisualBasicToolGroup"

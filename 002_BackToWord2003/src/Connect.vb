@@ -140,8 +140,7 @@ Imports Microsoft.Win32
         dialog.chkEMailToolBar.Checked = bVisibilityOfEMailToolBar
         dialog.chkWordCountToolBar.Checked = bVisibilityOfWordCountToolBar
         dialog.chkStartFromScratch.Checked = bStartFromScratch
-        Dim result As Integer = dialog.ShowDialog()
-        If (result = System.Windows.Forms.DialogResult.OK) Then
+        If (dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
             bVisibilityOfVisualBasicToolBar = dialog.chkVisualBasicToolBar.Checked
             bVisibilityOfWebToolBar = dialog.chkWebToolBar.Checked
             bVisibilityOfWebToolsToolBar = dialog.chkWebToolsToolBar.Checked
